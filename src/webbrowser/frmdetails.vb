@@ -1,0 +1,56 @@
+Namespace webbrowser
+Public Class frmdetails
+
+    Private Sub cmdCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCancel.Click
+        Me.Close()
+    End Sub
+
+    Private Sub cmdOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdOK.Click
+        ' txtUsername holds the backlink and txtPassword the RegNow ID, as their labels show.
+        Form1.surl = txtPadUrl.Text
+        Form1.semail = txtEmail.Text
+        Form1.suser = txtUsername.Text
+        Form1.spwd = txtPassword.Text
+
+        OpenDetails()
+        Me.Close()
+    End Sub
+
+    Private Sub OpenDetails()
+        ' Closes every open file so that file number 1 is free.
+        FileClose()
+
+        Dim sfilenameout As String = "details.txt"
+        FileOpen(1, sfilenameout, OpenMode.Output)
+
+        ' Fields are written in the same order frmdetails_Load reads them back. Write puts quotes
+        ' around each value, so commas inside a value are read back correctly by Input.
+        Write(1, Form1.surl)
+        Write(1, Form1.semail)
+        Write(1, Form1.suser)
+        Write(1, Form1.spwd)
+
+        FileClose(1)
+    End Sub
+
+    Private Sub frmdetails_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        Dim sfilename As String = "details.txt"
+        Dim strow As String = ""
+        Dim strpwd As String = ""
+        Dim semail As String = ""
+        Dim sgender As String = ""
+        FileClose(1)
+        FileOpen(1, sfilename, OpenMode.Input)
+        Input(1, strow)
+        Input(1, semail)
+        Input(1, sgender)
+        Input(1, strpwd)
+        FileClose(1)
+
+        txtPadUrl.Text = strow
+        txtEmail.Text = semail
+        txtUsername.Text = sgender
+        txtPassword.Text = strpwd
+    End Sub
+End Class
+End Namespace
