@@ -94,6 +94,8 @@ namespace Browser
 			using( FileStream fs = new FileStream(Application.StartupPath + "\\boonConfig.xml", FileMode.Open) )
 			{
 				BoonSerializableConfig config = (BoonSerializableConfig)xmlSerializer.Deserialize(fs);
+				foreach( System.Reflection.FieldInfo field in typeof(BoonSerializableConfig).GetFields(System.Reflection.BindingFlags.Instance | System.Reflection.BindingFlags.Public | System.Reflection.BindingFlags.NonPublic) )
+					field.SetValue(this, field.GetValue(config));
 				fs.Close();
 			}
 			}

@@ -22,6 +22,32 @@ namespace TabBrowser
 		 int GetURL(out IntPtr ppszUrl);
 	}
 
+	[ComImport, Guid("6D5140C1-7436-11CE-8034-00AA006009FA"), InterfaceType(ComInterfaceType.InterfaceIsIUnknown)]
+	public interface IServiceProvider
+	{
+		[PreserveSig]
+		int QueryService(
+			ref Guid guidService,
+			ref Guid riid,
+			[MarshalAs(UnmanagedType.Interface)] out object ppvObject
+			);
+	}
+
+	[ComImport, Guid("7EBFDD85-AD18-11d3-A4C5-00C04F72D6B8"), InterfaceType(ComInterfaceType.InterfaceIsIUnknown)]
+	public interface IEnumTravelLogEntry
+	{
+		[PreserveSig]
+		int Next(
+			[In, MarshalAs(UnmanagedType.U4)] int celt,
+			[MarshalAs(UnmanagedType.Interface)] out ITravelLogEntry rgelt,
+			[MarshalAs(UnmanagedType.U4)] out int pceltFetched
+			);
+		[PreserveSig]
+		int Skip([In, MarshalAs(UnmanagedType.U4)] int celt);
+		void Reset();
+		void Clone([MarshalAs(UnmanagedType.Interface)] out IEnumTravelLogEntry ppenum);
+	}
+
 	[ComImport, ComVisible(false), InterfaceType(ComInterfaceType.InterfaceIsIUnknown), Guid("7EBFDD80-AD18-11d3-A4C5-00C04F72D6B8")]
 	public interface ITravelLogStg
 	{
