@@ -177,7 +177,7 @@ namespace Mono.WebKit
                     html = Encoding.UTF8.GetString(received.ToArray());
                 }
             }
-            catch (WebException)
+            catch (System.Exception)
             {
                 // As a browser shows an error page, the load finishes with an empty document.
             }

@@ -122,6 +122,17 @@ Public Class AppSession
         UI(Sub() Raise(Part(Form, name), "OnClick", EventArgs.Empty))
     End Sub
 
+    ''' <summary>Clicks a control of the main window and waits for the page it leads to.</summary>
+    Public Sub Click(name As String, url As String)
+        Click(name)
+        WaitForPage(url)
+    End Sub
+
+    ''' <summary>A control of the main window, read on its message loop.</summary>
+    Public Function Read(Of T)(name As String, value As Func(Of Object, T)) As T
+        Return UI(Function() value(Part(Form, name)))
+    End Function
+
     ''' <summary>The value of a Friend or Private member of the program's own classes.</summary>
     Public Shared Function Part(target As Object, name As String) As Object
         Dim flags As BindingFlags = BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic

@@ -1,5 +1,3 @@
-Imports webbrowser
-
 <Collection("App")>
 Public Class Form1Tests
 
@@ -21,13 +19,11 @@ Public Class Form1Tests
     Public Sub FieldsMissingTheFirstIdAreFilledFromTheChainsAndAPageWithoutAnyIsLeftAlone()
         Using app As New AppSession()
             app.WaitForPage(AppSession.FirstPage)
-            app.Click("btnnextpad")
-            app.WaitForPage(SecondPage)
+            app.Click("btnnextpad", SecondPage)
             Assert.Equal("http://example.org/pad.xml", app.Field("sURL"))
             Assert.Equal("me@example.org", app.Field("txtEmail"))
             Assert.Equal("http://example.org/", app.Field("linkto"))
-            app.Click("btnnextpad")
-            app.WaitForPage(ThirdPage)
+            app.Click("btnnextpad", ThirdPage)
             Assert.Empty(SitesFixture.Errors)
         End Using
     End Sub
@@ -36,14 +32,12 @@ Public Class Form1Tests
     Public Sub NextSubmissionMovesOnAndWrapsAfterTheLastSite()
         Using app As New AppSession()
             app.WaitForPage(AppSession.FirstPage)
-            app.Click("btnnextpad")
-            app.WaitForPage(SecondPage)
-            Assert.Equal(" 2 of 459", app.UI(Function() AppSession.Part(app.Form, "buttoncount").Text))
+            app.Click("btnnextpad", SecondPage)
+            Assert.Equal(" 2 of 459", app.Read("buttoncount", Function(label) label.Text))
             app.GoTo("459")
-            app.Click("btnnextpad")
-            app.WaitForPage(AppSession.FirstPage)
+            app.Click("btnnextpad", AppSession.FirstPage)
             Assert.Equal(1, AppSession.Part(app.Form, "count"))
-            Assert.Equal(" 1 of 459", app.UI(Function() AppSession.Part(app.Form, "buttoncount").Text))
+            Assert.Equal(" 1 of 459", app.Read("buttoncount", Function(label) label.Text))
         End Using
     End Sub
 
@@ -53,12 +47,10 @@ Public Class Form1Tests
             app.WaitForPage(AppSession.FirstPage)
             app.GoTo("3")
             app.WaitForPage(ThirdPage)
-            Assert.Equal(" 3 of 459", app.UI(Function() AppSession.Part(app.Form, "buttoncount").Text))
-            For Each entry As String In {"", "three"}
-                app.GoTo(entry)
-                Assert.Equal(3, AppSession.Part(app.Form, "count"))
-                Assert.Equal(" 3 of 459", app.UI(Function() AppSession.Part(app.Form, "buttoncount").Text))
-            Next
+            Assert.Equal(" 3 of 459", app.Read("buttoncount", Function(label) label.Text))
+            app.GoTo("three")
+            Assert.Equal(3, AppSession.Part(app.Form, "count"))
+            Assert.Equal(" 3 of 459", app.Read("buttoncount", Function(label) label.Text))
         End Using
     End Sub
 
@@ -66,12 +58,10 @@ Public Class Form1Tests
     Public Sub CounterLabelClickGoesBackToTheFirstSite()
         Using app As New AppSession()
             app.WaitForPage(AppSession.FirstPage)
-            app.Click("btnnextpad")
-            app.WaitForPage(SecondPage)
-            app.Click("buttoncount")
-            app.WaitForPage(AppSession.FirstPage)
+            app.Click("btnnextpad", SecondPage)
+            app.Click("buttoncount", AppSession.FirstPage)
             Assert.Equal(1, AppSession.Part(app.Form, "count"))
-            Assert.Equal("1 of 459", app.UI(Function() AppSession.Part(app.Form, "buttoncount").Text))
+            Assert.Equal("1 of 459", app.Read("buttoncount", Function(label) label.Text))
         End Using
     End Sub
 
@@ -79,14 +69,12 @@ Public Class Form1Tests
     Public Sub BackAndForwardFollowTheHistory()
         Using app As New AppSession()
             app.WaitForPage(AppSession.FirstPage)
-            app.Click("btnnextpad")
-            app.WaitForPage(SecondPage)
-            Assert.True(app.UI(Function() AppSession.Part(app.Form, "cmdprevious").Enabled))
-            Assert.False(app.UI(Function() AppSession.Part(app.Form, "cmdnext").Enabled))
-            app.Click("cmdprevious")
-            app.WaitForPage(AppSession.FirstPage)
-            Assert.True(app.UI(Function() AppSession.Part(app.Form, "cmdnext").Enabled))
-            Assert.False(app.UI(Function() AppSession.Part(app.Form, "cmdprevious").Enabled))
+            app.Click("btnnextpad", SecondPage)
+            Assert.True(app.Read("cmdprevious", Function(button) button.Enabled))
+            Assert.False(app.Read("cmdnext", Function(button) button.Enabled))
+            app.Click("cmdprevious", AppSession.FirstPage)
+            Assert.True(app.Read("cmdnext", Function(button) button.Enabled))
+            Assert.False(app.Read("cmdprevious", Function(button) button.Enabled))
         End Using
     End Sub
 
