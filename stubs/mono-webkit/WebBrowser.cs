@@ -6,7 +6,6 @@
 // the call that started the load has returned. Members that Mono's WebBrowser, HtmlDocument and
 // HtmlElement do not call for the program's job throw NotSupportedException.
 using System;
-using System.Collections;
 using System.Collections.Generic;
 using System.IO;
 using System.Net;
