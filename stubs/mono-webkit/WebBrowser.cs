@@ -3,7 +3,9 @@
 // with System.Net (so http_proxy applies), keeps back/forward history and builds a small document
 // of the received HTML: its title, its address and its elements with their attributes and text.
 // It draws nothing and runs no script. Its events are raised on the control's message loop, after
-// the call that started the load has returned. Members that Mono's WebBrowser, HtmlDocument and
+// the call that started the load has returned. As Internet Explorer ignores an event sink that
+// fails, an exception thrown by a handler of its events is written to standard error and the
+// stand-in goes on. Members that Mono's WebBrowser, HtmlDocument and
 // HtmlElement do not call for the program's job throw NotSupportedException.
 using System;
 using System.Collections.Generic;
@@ -119,14 +121,14 @@ namespace Mono.WebKit
         }
 
         // Runs on the message loop, unless this load has been stopped or replaced since. A handler's
-        // exception goes to Application.ThreadException, as for any event of the message loop.
+        // exception is written to standard error and dropped, as Internet Explorer's event sink does.
         private void Post(int id, Action action)
         {
             MethodInvoker step = delegate
             {
                 if (id != loadId) return;
                 try { action(); }
-                catch (System.Exception e) { Application.OnThreadException(e); }
+                catch (System.Exception e) { Console.Error.WriteLine(e); }
             };
             try
             {

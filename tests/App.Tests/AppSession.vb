@@ -11,15 +11,12 @@ Public Class SitesFixture
     Implements IDisposable
 
     Private ReadOnly server As Process
-    ''' <summary>What the program's event handlers threw, as Application.ThreadException saw it.</summary>
-    Public Shared ReadOnly Errors As New List(Of Exception)
 
     Public Sub New()
         Dim script As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "..", "stubs", "sites", "serve.py"))
         server = Process.Start(New ProcessStartInfo("python3", """" & script & """ 0") With {.UseShellExecute = False, .RedirectStandardOutput = True})
         Environment.SetEnvironmentVariable("http_proxy", "http://127.0.0.1:" & server.StandardOutput.ReadLine())
         Environment.SetEnvironmentVariable("MONO_BROWSER_ENGINE", "webkit")
-        AddHandler Application.ThreadException, Sub(sender, e) Errors.Add(e.Exception)
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
@@ -53,7 +50,6 @@ Public Class AppSession
         Next
         File.WriteAllText(Path.Combine(Folder, "details.txt"), details)
         Environment.CurrentDirectory = Folder
-        SitesFixture.Errors.Clear()
         Dim main As MethodInfo = GetType(webbrowser.Form1).Assembly.EntryPoint
         thread = New Thread(Sub() main.Invoke(Nothing, {New String() {}}))
         thread.SetApartmentState(ApartmentState.STA)

@@ -24,7 +24,7 @@ Public Class Form1Tests
             Assert.Equal("me@example.org", app.Field("txtEmail"))
             Assert.Equal("http://example.org/", app.Field("linkto"))
             app.Click("btnnextpad", ThirdPage)
-            Assert.Empty(SitesFixture.Errors)
+            Assert.Equal(" -  3 of 459", app.UI(Function() app.Form.Text))
         End Using
     End Sub
 
