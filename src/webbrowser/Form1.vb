@@ -60,16 +60,19 @@ Public Class Form1
             ' File number 1 is closed first so that FileOpen does not fail if that number was left
             ' open.
             FileClose(1)
-            ' details.txt is opened relative to the working directory. If it is absent, FileOpen
-            ' throws out of this handler, since nothing here catches it.
-            FileOpen(1, fn, OpenMode.Input)
-            ' The reads must stay in the order the file was written: link, e-mail, backlink value,
-            ' affiliate value. Swapping them puts each value into the wrong set of page fields.
-            Input(1, surl)
-            Input(1, semail)
-            Input(1, suser)
-            Input(1, spwd)
-            FileClose(1)
+            ' details.txt is opened relative to the working directory. If it is absent, nothing is
+            ' read and the link stays empty.
+            If IO.File.Exists(fn) Then
+                FileOpen(1, fn, OpenMode.Input)
+                ' The reads must stay in the order the file was written: link, e-mail, backlink
+                ' value, affiliate value. Swapping them puts each value into the wrong set of page
+                ' fields.
+                Input(1, surl)
+                Input(1, semail)
+                Input(1, suser)
+                Input(1, spwd)
+                FileClose(1)
+            End If
             ' An empty link means no details have been saved yet, so the details dialog is shown.
             ' The values are not read again from details.txt in this handler after the dialog
             ' closes.
@@ -152,9 +155,7 @@ Public Class Form1
     Private Sub ToolStripButton1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton1.Click
         Try
             disablebuttons()
-            ' Text shorter than seven characters makes Substring throw. The empty Catch then drops
-            ' the click, and nothing is navigated.
-            If txtlocation.Text.Substring(0, 7) = "http://" Then
+            If txtlocation.Text.StartsWith("http://") Then
 
                 browser.Navigate(txtlocation.Text)
             Else
@@ -185,7 +186,7 @@ Public Class Form1
     End Sub
     ''' <summary>
     ''' Fallback chain for the link field, tried after "padurl" fails in filllocation. Any
-    ''' exception, usually the NullReferenceException from setting InnerText on a Nothing lookup,
+    ''' exception, usually the NullReferenceException from setting the value of a Nothing lookup,
     ''' moves intcount on by one and recurses into the next case. When intcount - 1 passes the last
     ''' case, no case matches and nothing throws, so the recursion ends and the whole stack unwinds
     ''' quietly. That caps the depth at one frame per case plus one.
@@ -199,227 +200,227 @@ Public Class Form1
             Select Case intcount - 1
                 Case 0
                     returnValue = browser.Document.GetElementById("notes")
-                    returnValue.InnerText = surl
+                    returnValue.SetAttribute("value", surl)
                 Case 1
                     returnValue = browser.Document.GetElementById("url")
-                    returnValue.InnerText = surl
+                    returnValue.SetAttribute("value", surl)
                 Case 2
                     returnValue = browser.Document.GetElementById("sURL")
-                    returnValue.InnerText = surl
+                    returnValue.SetAttribute("value", surl)
                 Case 3
                     returnValue = browser.Document.GetElementById("XMLURL")
-                    returnValue.InnerText = surl
+                    returnValue.SetAttribute("value", surl)
                 Case 4
                     returnValue = browser.Document.GetElementById("edt_pad_location")
-                    returnValue.InnerText = surl
+                    returnValue.SetAttribute("value", surl)
                 Case 5
                     returnValue = browser.Document.GetElementById("pad_url")
-                    returnValue.InnerText = surl
+                    returnValue.SetAttribute("value", surl)
                 Case 6
                     returnValue = browser.Document.GetElementById("edt_posting_pad_url")
-                    returnValue.InnerText = surl
+                    returnValue.SetAttribute("value", surl)
                 Case 7
                     returnValue = browser.Document.GetElementById("padfile")
-                    returnValue.InnerText = surl
+                    returnValue.SetAttribute("value", surl)
 
                 Case 8
                     returnValue = browser.Document.GetElementById("ctl00$DefaultContent$_PadUrlTextBox")
-                    returnValue.InnerText = surl
+                    returnValue.SetAttribute("value", surl)
                 Case 9
                     returnValue = browser.Document.GetElementById("input_url")
-                    returnValue.InnerText = surl
+                    returnValue.SetAttribute("value", surl)
                 Case 10
                     returnValue = browser.Document.GetElementById("module_catalog_form_submit_software_pad_1_pad_url")
-                    returnValue.InnerText = surl
+                    returnValue.SetAttribute("value", surl)
                 Case 11
                     returnValue = browser.Document.GetElementById("SubmitContent1:tbPad")
-                    returnValue.InnerText = surl
+                    returnValue.SetAttribute("value", surl)
                 Case 12
                     returnValue = browser.Document.GetElementById("txtPadURL")
-                    returnValue.InnerText = surl
+                    returnValue.SetAttribute("value", surl)
                 Case 13
                     returnValue = browser.Document.GetElementById("pad")
-                    returnValue.InnerText = surl
+                    returnValue.SetAttribute("value", surl)
                 Case 14
                     returnValue = browser.Document.GetElementById("template$m_PADURL")
-                    returnValue.InnerText = surl
+                    returnValue.SetAttribute("value", surl)
                 Case 15
                     returnValue = browser.Document.GetElementById("wpcf_msg")
-                    returnValue.InnerText = surl
+                    returnValue.SetAttribute("value", surl)
                 Case 16
                     returnValue = browser.Document.GetElementById("submit$txtPadUrl")
-                    returnValue.InnerText = surl
+                    returnValue.SetAttribute("value", surl)
                 Case 17
                     returnValue = browser.Document.GetElementById("ctl00$MainContentPlaceHolder$PADSubmitFormView$PADUrlTextBox")
-                    returnValue.InnerText = surl
+                    returnValue.SetAttribute("value", surl)
                 Case 18
                     returnValue = browser.Document.GetElementById("pf_nobot")
-                    returnValue.InnerText = surl
+                    returnValue.SetAttribute("value", surl)
                 Case 19
                     returnValue = browser.Document.GetElementById("p")
-                    returnValue.InnerText = surl
+                    returnValue.SetAttribute("value", surl)
                 Case 20
                     returnValue = browser.Document.GetElementById("urlpad")
-                    returnValue.InnerText = surl
+                    returnValue.SetAttribute("value", surl)
                 Case 21
                     returnValue = browser.Document.GetElementById("txtUrlPadFile")
-                    returnValue.InnerText = surl
+                    returnValue.SetAttribute("value", surl)
                 Case 22
                     returnValue = browser.Document.GetElementById("xml")
-                    returnValue.InnerText = surl
+                    returnValue.SetAttribute("value", surl)
                 Case 23
                     returnValue = browser.Document.GetElementById("pad_location")
-                    returnValue.InnerText = surl
+                    returnValue.SetAttribute("value", surl)
                 Case 24
                     returnValue = browser.Document.GetElementById("path")
-                    returnValue.InnerText = surl
+                    returnValue.SetAttribute("value", surl)
                 Case 25
                     returnValue = browser.Document.GetElementById("xmlpath")
-                    returnValue.InnerText = surl
+                    returnValue.SetAttribute("value", surl)
                 Case 26
                     returnValue = browser.Document.GetElementById("PAD_File_URL")
-                    returnValue.InnerText = surl
+                    returnValue.SetAttribute("value", surl)
                 Case 27
                     returnValue = browser.Document.GetElementById("url_pad")
-                    returnValue.InnerText = surl
+                    returnValue.SetAttribute("value", surl)
                 Case 28
                     returnValue = browser.Document.GetElementById("txt_PadUrl")
-                    returnValue.InnerText = surl
+                    returnValue.SetAttribute("value", surl)
                 Case 29
                     returnValue = browser.Document.GetElementById("purl")
-                    returnValue.InnerText = surl
+                    returnValue.SetAttribute("value", surl)
                 Case 30
                     returnValue = browser.Document.GetElementById("mypad")
-                    returnValue.InnerText = surl
+                    returnValue.SetAttribute("value", surl)
                 Case 31
                     returnValue = browser.Document.GetElementById("txtPadFileURL")
-                    returnValue.InnerText = surl
+                    returnValue.SetAttribute("value", surl)
                 Case 32
                     returnValue = browser.Document.GetElementById("ctl00$ctl00$PageBody$Left$TextBox1")
-                    returnValue.InnerText = surl
+                    returnValue.SetAttribute("value", surl)
                 Case 33
                     returnValue = browser.Document.GetElementById("pname")
-                    returnValue.InnerText = surl
+                    returnValue.SetAttribute("value", surl)
                 Case 34
                     returnValue = browser.Document.GetElementById("so")
-                    returnValue.InnerText = surl
+                    returnValue.SetAttribute("value", surl)
                 Case 35
                     returnValue = browser.Document.GetElementById("PADXML")
-                    returnValue.InnerText = surl
+                    returnValue.SetAttribute("value", surl)
                 Case 36
                     returnValue = browser.Document.GetElementById("mf_padfile")
-                    returnValue.InnerText = surl
+                    returnValue.SetAttribute("value", surl)
                 Case 37
                     returnValue = browser.Document.GetElementById("ctl00$MainContentPlaceHolder$tbPADFile")
-                    returnValue.InnerText = surl
+                    returnValue.SetAttribute("value", surl)
                 Case 38
                     returnValue = browser.Document.GetElementById("urlpad2")
-                    returnValue.InnerText = surl
+                    returnValue.SetAttribute("value", surl)
                 Case 39
                     returnValue = browser.Document.GetElementById("nfo[pad_url]")
-                    returnValue.InnerText = surl
+                    returnValue.SetAttribute("value", surl)
                 Case 40
                     returnValue = browser.Document.GetElementById("subject")
-                    returnValue.InnerText = surl
+                    returnValue.SetAttribute("value", surl)
                 Case 41
                     returnValue = browser.Document.GetElementById("ss_padurl")
-                    returnValue.InnerText = surl
+                    returnValue.SetAttribute("value", surl)
                 Case 42
                     returnValue = browser.Document.GetElementById("ctl0$Main$tbxPadUrl")
-                    returnValue.InnerText = surl
+                    returnValue.SetAttribute("value", surl)
                 Case 43
                     returnValue = browser.Document.GetElementById("ctl00$ctl00$ContentPlaceHolder1$ContentPlaceHolder1$txtUrl")
-                    returnValue.InnerText = surl
+                    returnValue.SetAttribute("value", surl)
                 Case 44
                     returnValue = browser.Document.GetElementById("txtURL")
-                    returnValue.InnerText = surl
+                    returnValue.SetAttribute("value", surl)
                 Case 45
                     returnValue = browser.Document.GetElementById("notes")
-                    returnValue.InnerText = surl
+                    returnValue.SetAttribute("value", surl)
                 Case 46
                     returnValue = browser.Document.GetElementById("ctl00$MainContent$PADURLBox")
-                    returnValue.InnerText = surl
+                    returnValue.SetAttribute("value", surl)
                 Case 47
                     returnValue = browser.Document.GetElementById("ValidateURL")
-                    returnValue.InnerText = surl
+                    returnValue.SetAttribute("value", surl)
                 Case 48
                     returnValue = browser.Document.GetElementById("TextBox1")
-                    returnValue.InnerText = surl
+                    returnValue.SetAttribute("value", surl)
                 Case 49
                     returnValue = browser.Document.GetElementById("padFileUrl")
-                    returnValue.InnerText = surl
+                    returnValue.SetAttribute("value", surl)
                 Case 50
                     returnValue = browser.Document.GetElementById("q")
-                    returnValue.InnerText = surl
+                    returnValue.SetAttribute("value", surl)
                 Case 51
                     returnValue = browser.Document.GetElementById("padurl8652")
-                    returnValue.InnerText = surl
+                    returnValue.SetAttribute("value", surl)
                 Case 52
                     returnValue = browser.Document.GetElementById("f_pad_url")
-                    returnValue.InnerText = surl
+                    returnValue.SetAttribute("value", surl)
                 Case 53
                     returnValue = browser.Document.GetElementById("data[pad_url]")
-                    returnValue.InnerText = surl
+                    returnValue.SetAttribute("value", surl)
                 Case 54
                     returnValue = browser.Document.GetElementById("edt_posting_pad_url")
-                    returnValue.InnerText = surl
+                    returnValue.SetAttribute("value", surl)
                 Case 55
                     returnValue = browser.Document.GetElementById("module_custom_form_submit_software_pad_1_pad_url")
-                    returnValue.InnerText = surl
+                    returnValue.SetAttribute("value", surl)
                 Case 56
                     returnValue = browser.Document.GetElementById("cale_pad")
-                    returnValue.InnerText = surl
+                    returnValue.SetAttribute("value", surl)
                 Case 57
                     returnValue = browser.Document.GetElementById("ctl00$ContentPlaceHolder2$tbPADUrl")
-                    returnValue.InnerText = surl
+                    returnValue.SetAttribute("value", surl)
                 Case 58
                     returnValue = browser.Document.GetElementById("pad_link")
-                    returnValue.InnerText = surl
+                    returnValue.SetAttribute("value", surl)
                 Case 59
                     returnValue = browser.Document.GetElementById("file")
-                    returnValue.InnerText = surl
+                    returnValue.SetAttribute("value", surl)
                 Case 60
                     returnValue = browser.Document.GetElementById("ctl00$ctl00$body$body$txtPADLocation")
-                    returnValue.InnerText = surl
+                    returnValue.SetAttribute("value", surl)
                 Case 61
                     returnValue = browser.Document.GetElementById("urlfile")
-                    returnValue.InnerText = surl
+                    returnValue.SetAttribute("value", surl)
                 Case 62
                     returnValue = browser.Document.GetElementById("pads")
-                    returnValue.InnerText = surl
+                    returnValue.SetAttribute("value", surl)
                 Case 63
                     returnValue = browser.Document.GetElementById("xml_pad")
-                    returnValue.InnerText = surl
+                    returnValue.SetAttribute("value", surl)
                 Case 64
                     returnValue = browser.Document.GetElementById("sPadURL")
-                    returnValue.InnerText = surl
+                    returnValue.SetAttribute("value", surl)
                 Case 65
                     returnValue = browser.Document.GetElementById("eform[pad_url:*]")
-                    returnValue.InnerText = surl
+                    returnValue.SetAttribute("value", surl)
                 Case 66
                     returnValue = browser.Document.GetElementById("ctl00$cphMaster$txtPADURL")
-                    returnValue.InnerText = surl
+                    returnValue.SetAttribute("value", surl)
                 Case 67
                     returnValue = browser.Document.GetElementById("manyurls")
-                    returnValue.InnerText = surl
+                    returnValue.SetAttribute("value", surl)
                 Case 68
                     returnValue = browser.Document.GetElementById("padfilename")
-                    returnValue.InnerText = surl
+                    returnValue.SetAttribute("value", surl)
                 Case 69
                     returnValue = browser.Document.GetElementById("TextBoxURL")
-                    returnValue.InnerText = surl
+                    returnValue.SetAttribute("value", surl)
                 Case 70
                     returnValue = browser.Document.GetElementById("url_pad_file")
-                    returnValue.InnerText = surl
+                    returnValue.SetAttribute("value", surl)
                 Case 71
                     returnValue = browser.Document.GetElementById("padlocation")
-                    returnValue.InnerText = surl
+                    returnValue.SetAttribute("value", surl)
                 Case 72
                     returnValue = browser.Document.GetElementById("padurls")
-                    returnValue.InnerText = surl
+                    returnValue.SetAttribute("value", surl)
                 Case 73
                     returnValue = browser.Document.GetElementById("module_catalog_form_submit_software_pad_1_pad_url")
-                    returnValue.InnerText = surl
+                    returnValue.SetAttribute("value", surl)
             End Select
         Catch ex As Exception
             intcount += 1
@@ -436,40 +437,40 @@ Public Class Form1
             Select Case intcount - 1
                 Case 0
                     returnValue = browser.Document.GetElementById("Femail")
-                    returnValue.InnerText = semail
+                    returnValue.SetAttribute("value", semail)
                 Case 1
                     returnValue = browser.Document.GetElementById("EMAIL")
-                    returnValue.InnerText = semail
+                    returnValue.SetAttribute("value", semail)
                 Case 2
                     returnValue = browser.Document.GetElementById("txtEmail")
-                    returnValue.InnerText = semail
+                    returnValue.SetAttribute("value", semail)
                 Case 3
                     returnValue = browser.Document.GetElementById("contact_mail")
-                    returnValue.InnerText = semail
+                    returnValue.SetAttribute("value", semail)
                 Case 4
                     returnValue = browser.Document.GetElementById("pademail")
-                    returnValue.InnerText = semail
+                    returnValue.SetAttribute("value", semail)
                 Case 5
                     returnValue = browser.Document.GetElementById("mf_email")
-                    returnValue.InnerText = semail
+                    returnValue.SetAttribute("value", semail)
                 Case 6
                     returnValue = browser.Document.GetElementById("edt_posting_email")
-                    returnValue.InnerText = semail
+                    returnValue.SetAttribute("value", semail)
                 Case 7
                     returnValue = browser.Document.GetElementById("mail")
-                    returnValue.InnerText = semail
+                    returnValue.SetAttribute("value", semail)
                 Case 8
                     returnValue = browser.Document.GetElementById("AccountEmail")
-                    returnValue.InnerText = semail
+                    returnValue.SetAttribute("value", semail)
                 Case 9
                     returnValue = browser.Document.GetElementById("contact_email")
-                    returnValue.InnerText = semail
+                    returnValue.SetAttribute("value", semail)
                 Case 10
                     returnValue = browser.Document.GetElementById("email_add")
-                    returnValue.InnerText = semail
+                    returnValue.SetAttribute("value", semail)
                 Case 11
                     returnValue = browser.Document.GetElementById("SEmail")
-                    returnValue.InnerText = semail
+                    returnValue.SetAttribute("value", semail)
             End Select
         Catch ex As Exception
             intcount += 1
@@ -485,64 +486,64 @@ Public Class Form1
             Select Case intcount - 1
                 Case 0
                     returnValue = browser.Document.GetElementById("affiliateid")
-                    returnValue.InnerText = spwd
+                    returnValue.SetAttribute("value", spwd)
                 Case 1
                     returnValue = browser.Document.GetElementById("regnow")
-                    returnValue.InnerText = spwd
+                    returnValue.SetAttribute("value", spwd)
                 Case 2
                     returnValue = browser.Document.GetElementById("module_catalog_form_submit_software_pad_1_regnow_id")
-                    returnValue.InnerText = spwd
+                    returnValue.SetAttribute("value", spwd)
                 Case 3
                     returnValue = browser.Document.GetElementById("regnowId")
-                    returnValue.InnerText = spwd
+                    returnValue.SetAttribute("value", spwd)
                 Case 4
                     returnValue = browser.Document.GetElementById("product_id")
-                    returnValue.InnerText = spwd
+                    returnValue.SetAttribute("value", spwd)
                 Case 5
                     returnValue = browser.Document.GetElementById("regnow_id")
-                    returnValue.InnerText = spwd
+                    returnValue.SetAttribute("value", spwd)
                 Case 6
                     returnValue = browser.Document.GetElementById("regid")
-                    returnValue.InnerText = spwd
+                    returnValue.SetAttribute("value", spwd)
                 Case 7
                     returnValue = browser.Document.GetElementById("affRN")
-                    returnValue.InnerText = spwd
+                    returnValue.SetAttribute("value", spwd)
                 Case 8
                     returnValue = browser.Document.GetElementById("id_regnow")
-                    returnValue.InnerText = spwd
+                    returnValue.SetAttribute("value", spwd)
                 Case 9
                     returnValue = browser.Document.GetElementById("module_custom_form_submit_software_pad_1_regnow_id")
-                    returnValue.InnerText = spwd
+                    returnValue.SetAttribute("value", spwd)
                 Case 10
                     returnValue = browser.Document.GetElementById("RegNowPR_ID")
-                    returnValue.InnerText = spwd
+                    returnValue.SetAttribute("value", spwd)
                 Case 11
                     returnValue = browser.Document.GetElementById("nid")
-                    returnValue.InnerText = spwd
+                    returnValue.SetAttribute("value", spwd)
                 Case 12
                     returnValue = browser.Document.GetElementById("regnow_product_id")
-                    returnValue.InnerText = spwd
+                    returnValue.SetAttribute("value", spwd)
                 Case 13
                     returnValue = browser.Document.GetElementById("prodid")
-                    returnValue.InnerText = spwd
+                    returnValue.SetAttribute("value", spwd)
                 Case 14
                     returnValue = browser.Document.GetElementById("submit$txtRegnow")
-                    returnValue.InnerText = spwd
+                    returnValue.SetAttribute("value", spwd)
                 Case 15
                     returnValue = browser.Document.GetElementById("regnowprod")
-                    returnValue.InnerText = spwd
+                    returnValue.SetAttribute("value", spwd)
                 Case 16
                     returnValue = browser.Document.GetElementById("regnowpid")
-                    returnValue.InnerText = spwd
+                    returnValue.SetAttribute("value", spwd)
                 Case 17
                     returnValue = browser.Document.GetElementById("reg")
-                    returnValue.InnerText = spwd
+                    returnValue.SetAttribute("value", spwd)
                 Case 18
                     returnValue = browser.Document.GetElementById("regnowapplid")
-                    returnValue.InnerText = spwd
+                    returnValue.SetAttribute("value", spwd)
                 Case 19
                     returnValue = browser.Document.GetElementById("eform[regnow_product_id:]")
-                    returnValue.InnerText = spwd
+                    returnValue.SetAttribute("value", spwd)
             End Select
         Catch ex As Exception
             intcount += 1
@@ -558,52 +559,52 @@ Public Class Form1
             Select Case intcount - 1
                 Case 0
                     returnValue = browser.Document.GetElementById("backlink")
-                    returnValue.InnerText = suser
+                    returnValue.SetAttribute("value", suser)
                 Case 1
                     returnValue = browser.Document.GetElementById("linkbackurl")
-                    returnValue.InnerText = suser
+                    returnValue.SetAttribute("value", suser)
                 Case 2
                     returnValue = browser.Document.GetElementById("linkurl")
-                    returnValue.InnerText = suser
+                    returnValue.SetAttribute("value", suser)
                 Case 3
                     returnValue = browser.Document.GetElementById("linkto")
-                    returnValue.InnerText = suser
+                    returnValue.SetAttribute("value", suser)
                 Case 4
                     returnValue = browser.Document.GetElementById("lback")
-                    returnValue.InnerText = suser
+                    returnValue.SetAttribute("value", suser)
                 Case 5
                     returnValue = browser.Document.GetElementById("pageLink")
-                    returnValue.InnerText = suser
+                    returnValue.SetAttribute("value", suser)
                 Case 6
                     returnValue = browser.Document.GetElementById("ctl00$ContentPlaceHolder2$tbReciprical")
-                    returnValue.InnerText = suser
+                    returnValue.SetAttribute("value", suser)
                 Case 7
                     returnValue = browser.Document.GetElementById("link")
-                    returnValue.InnerText = suser
+                    returnValue.SetAttribute("value", suser)
                 Case 8
                     returnValue = browser.Document.GetElementById("PADUrl2")
-                    returnValue.InnerText = suser
+                    returnValue.SetAttribute("value", suser)
                 Case 9
                     returnValue = browser.Document.GetElementById("back_link")
-                    returnValue.InnerText = suser
+                    returnValue.SetAttribute("value", suser)
                 Case 10
                     returnValue = browser.Document.GetElementById("pad_backlink")
-                    returnValue.InnerText = suser
+                    returnValue.SetAttribute("value", suser)
                 Case 11
                     returnValue = browser.Document.GetElementById("reclinkurl")
-                    returnValue.InnerText = suser
+                    returnValue.SetAttribute("value", suser)
                 Case 12
                     returnValue = browser.Document.GetElementById("site")
-                    returnValue.InnerText = suser
+                    returnValue.SetAttribute("value", suser)
                 Case 13
                     returnValue = browser.Document.GetElementById("lburl")
-                    returnValue.InnerText = suser
+                    returnValue.SetAttribute("value", suser)
                 Case 14
                     returnValue = browser.Document.GetElementById("linkback")
-                    returnValue.InnerText = suser
+                    returnValue.SetAttribute("value", suser)
                 Case 15
                     returnValue = browser.Document.GetElementById("backurl")
-                    returnValue.InnerText = suser
+                    returnValue.SetAttribute("value", suser)
             End Select
         Catch ex As Exception
             intcount += 1
@@ -612,7 +613,7 @@ Public Class Form1
     End Sub
     ''' <summary>
     ''' Category chain. It uses its own counter, catcount, so resetting intcount does not affect it.
-    ''' It sets the "value" attribute rather than InnerText, and each value is the literal the
+    ''' Like the other chains it sets the "value" attribute, and each value is the literal the
     ''' matching site expects for its own field.
     ''' </summary>
     Private Sub returnValueOF5()
@@ -656,7 +657,7 @@ Public Class Form1
             ' partway down its list.
             intcount = 1
             returnValue = browser.Document.GetElementById("padurl")
-            returnValue.InnerText = surl
+            returnValue.SetAttribute("value", surl)
         Catch ex As Exception
             returnValueOF1()
         End Try
@@ -665,7 +666,7 @@ Public Class Form1
         Try
             intcount = 1
             returnValue = browser.Document.GetElementById("email_log")
-            returnValue.InnerText = semail
+            returnValue.SetAttribute("value", semail)
         Catch ex As Exception
             returnValueOF2()
         End Try
@@ -674,7 +675,7 @@ Public Class Form1
         Try
             intcount = 1
             returnValue = browser.Document.GetElementById("pass_log")
-            returnValue.InnerText = spwd
+            returnValue.SetAttribute("value", spwd)
         Catch ex As Exception
             returnValueOF3()
         End Try
@@ -683,7 +684,7 @@ Public Class Form1
         Try
             intcount = 1
             returnValue = browser.Document.GetElementById("form_input_login_username")
-            returnValue.InnerText = suser
+            returnValue.SetAttribute("value", suser)
         Catch ex As Exception
             returnValueOF4()
         End Try
@@ -715,9 +716,12 @@ Public Class Form1
             ' Cancel or an empty entry returns "". Int then throws before count changes, and the
             ' Catch only rewrites the label with the old position.
             printdata = InputBox("Enter the #", "GOTO a specific shareware site")
+            ' A number outside 1 to 459 is refused in the same way.
+            If Int(printdata) < 1 Or Int(printdata) > 459 Then Throw New ArgumentOutOfRangeException("printdata")
             count = Int(printdata)
-            ' The total 459 also appears in btnnextpad_Click, buttoncount_Click, the Catch below
-            ' and the designer label. All of them must change together with the pages list.
+            ' The total 459 also appears in the check above, btnnextpad_Click, buttoncount_Click,
+            ' the Catch below and the designer label. All of them must change together with the
+            ' pages list.
             buttoncount.Text = Str(count) & " of 459"
             printdata = printdata
             browser.Navigate(pages(printdata))
@@ -1228,14 +1232,18 @@ Public Class Form1
         ' The image is loaded from the working directory on every hover. The Bitmap constructor
         ' throws if the file is missing, and nothing here catches it.
         Dim pic As New Bitmap("nextsubmission3.png")
+        Dim previous As Image = btnnextpad.Image
         btnnextpad.Image = pic
+        previous.Dispose()
     End Sub
 
     Private Sub btnnextpad_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnnextpad.MouseLeave
         ' This restores the resting image, loaded from the working directory in the same way as on
         ' hover.
         Dim pic As New Bitmap("nextsubmission2.png")
+        Dim previous As Image = btnnextpad.Image
         btnnextpad.Image = pic
+        previous.Dispose()
     End Sub
 End Class
 End Namespace

@@ -40,12 +40,15 @@ Public Class frmdetails
         Dim semail As String = ""
         Dim sgender As String = ""
         FileClose(1)
-        FileOpen(1, sfilename, OpenMode.Input)
-        Input(1, strow)
-        Input(1, semail)
-        Input(1, sgender)
-        Input(1, strpwd)
-        FileClose(1)
+        ' Before the details are first saved there is no file, and the fields stay empty.
+        If IO.File.Exists(sfilename) Then
+            FileOpen(1, sfilename, OpenMode.Input)
+            Input(1, strow)
+            Input(1, semail)
+            Input(1, sgender)
+            Input(1, strpwd)
+            FileClose(1)
+        End If
 
         txtPadUrl.Text = strow
         txtEmail.Text = semail

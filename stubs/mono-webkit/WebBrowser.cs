@@ -6,7 +6,8 @@
 // the call that started the load has returned. As Internet Explorer ignores an event sink that
 // fails, an exception thrown by a handler of its events is written to standard error and the
 // stand-in goes on. Members that Mono's WebBrowser, HtmlDocument and
-// HtmlElement do not call for the program's job throw NotSupportedException.
+// HtmlElement do not call for the program's job throw NotSupportedException, and so does a write
+// of an input element's text, as in Internet Explorer: an input's field is its value.
 using System;
 using System.Collections.Generic;
 using System.IO;
@@ -295,16 +296,25 @@ namespace Mono.WebKit
     {
         private readonly Document owner;
         private readonly Dictionary<string, string> attributes = new Dictionary<string, string>(StringComparer.OrdinalIgnoreCase);
+        private string innerText = "";
 
         public Element(Document owner, string tagName)
         {
             this.owner = owner;
             TagName = tagName;
-            InnerText = "";
         }
 
         public string TagName { get; }
-        public string InnerText { get; set; }
+
+        public string InnerText
+        {
+            get => innerText;
+            set
+            {
+                if (TagName == "INPUT") throw new NotSupportedException("an input element has no inner text");
+                innerText = value;
+            }
+        }
         public override string LocalName => TagName.ToLowerInvariant();
         public override IDocument Owner => owner;
         public override NodeType Type => NodeType.Element;

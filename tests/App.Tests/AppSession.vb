@@ -31,7 +31,7 @@ End Class
 
 ''' <summary>
 ''' Starts the program as its own Main does, on a thread of its own, in a fresh working folder
-''' holding the given details.txt, and lets a test work on its main window.
+''' holding the given details.txt (none for Nothing), and lets a test work on its main window.
 ''' </summary>
 Public Class AppSession
     Implements IDisposable
@@ -48,7 +48,7 @@ Public Class AppSession
         For Each name As String In {"nextsubmission2.png", "nextsubmission3.png"}
             File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, name), Path.Combine(Folder, name))
         Next
-        File.WriteAllText(Path.Combine(Folder, "details.txt"), details)
+        If details IsNot Nothing Then File.WriteAllText(Path.Combine(Folder, "details.txt"), details)
         Environment.CurrentDirectory = Folder
         Dim main As MethodInfo = GetType(webbrowser.Form1).Assembly.EntryPoint
         thread = New Thread(Sub() main.Invoke(Nothing, {New String() {}}))
@@ -143,9 +143,9 @@ Public Class AppSession
         Return target.GetType().GetMethod(name, flags).Invoke(target, args)
     End Function
 
-    ''' <summary>The text of an element of the page the browser shows.</summary>
+    ''' <summary>The value of a field of the page the browser shows.</summary>
     Public Function Field(id As String) As String
-        Return UI(Function() Part(Form, "browser").Document.GetElementById(id).InnerText)
+        Return UI(Function() Part(Form, "browser").Document.GetElementById(id).GetAttribute("value"))
     End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose

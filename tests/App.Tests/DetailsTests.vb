@@ -41,4 +41,16 @@ Public Class DetailsTests
             Assert.Equal("http://a.example/", app.Field("form_input_login_username"))
         End Using
     End Sub
+
+    <Fact>
+    Public Sub StartInAFolderWithoutDetailsAsksForThemWithEmptyFields()
+        Using app As New AppSession(Nothing)
+            Dim dialog As Form = app.WaitFor(Function() app.FindForm("frmdetails"))
+            Assert.Equal("", app.UI(Function() AppSession.Part(dialog, "txtPadUrl").Text))
+            Enter(app, dialog, {"http://a.example/pad.xml", "x@a.example", "http://a.example/", ""})
+            app.WaitForPage("http://submitsite.example/submit.php")
+            Assert.Equal("http://a.example/pad.xml", app.Field("padurl"))
+            Assert.True(File.Exists(Path.Combine(app.Folder, "details.txt")))
+        End Using
+    End Sub
 End Class
