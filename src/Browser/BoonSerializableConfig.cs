@@ -4,6 +4,8 @@ using System.Xml.Serialization;
 using System.IO;
 using System.Windows.Forms;
 using System.Text.RegularExpressions; 
+using System.Text;
+using System.Security.Cryptography;
 namespace Browser
 {
 	[Serializable, XmlRoot("BoonConfigSerializableRoot")]
@@ -201,11 +203,31 @@ namespace Browser
 			set{ loginMailAddress_ = value; }
 		}
 
-		[XmlElement(ElementName="loginPassword", IsNullable = false)]
+		[XmlIgnore]
 		public string loginPassword
 		{
 			get{ return loginPassword_; }
 			set{ loginPassword_ = value; }
+		}
+
+		/// <summary>
+		/// The password as the file holds it: protected for the current user. A password that an
+		/// earlier file holds in plain text is read as it is.
+		/// </summary>
+		[XmlElement(ElementName="loginPassword", IsNullable = false)]
+		public string protectedLoginPassword
+		{
+			get{ return Convert.ToBase64String( ProtectedData.Protect(Encoding.UTF8.GetBytes(loginPassword_), null, DataProtectionScope.CurrentUser) ); }
+			set{
+				try
+				{
+					loginPassword_ = Encoding.UTF8.GetString( ProtectedData.Unprotect(Convert.FromBase64String(value), null, DataProtectionScope.CurrentUser) );
+				}
+				catch(Exception)
+				{
+					loginPassword_ = value;
+				}
+			}
 		}
 
 		[XmlElement(ElementName="isSwfPlayedOnLocalPlayer", IsNullable = false)]

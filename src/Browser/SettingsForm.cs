@@ -103,7 +103,7 @@ namespace Browser
             if ( this.textBox102_SaveFolder.Text.Equals(String.Empty) )
             {
                 MessageBox.Show("保存先フォルダを入力してください。");
-                this.tabControl01_Settings.TabPages[0].Select();
+                this.tabControl01_Settings.SelectTab(0);
                 this.textBox102_SaveFolder.Focus();
                 return false;
             }
@@ -111,7 +111,7 @@ namespace Browser
             if ( Directory.Exists(this.textBox102_SaveFolder.Text) == false )
             {
                 MessageBox.Show("保存先フォルダが存在しません。\nフォルダを作成してください。");
-                this.tabControl01_Settings.TabPages[0].Select();
+                this.tabControl01_Settings.SelectTab(0);
                 this.textBox102_SaveFolder.Focus();
                 return false;
             }
@@ -121,10 +121,10 @@ namespace Browser
                 textBox103_MaxDownloadConnections.Text = "1";
             }
 
-            if ( Regex.IsMatch(this.textBox103_MaxDownloadConnections.Text, @"[^1-3]") )
+            if ( !Regex.IsMatch(this.textBox103_MaxDownloadConnections.Text, @"^[1-3]$") )
             {
                 MessageBox.Show("最大ダウンロード数は1-3の範囲で入力してください。");
-                this.tabControl01_Settings.TabPages[0].Select();
+                this.tabControl01_Settings.SelectTab(0);
                 this.textBox103_MaxDownloadConnections.Focus();
                 return false;
             }
@@ -137,7 +137,7 @@ namespace Browser
             if ( Regex.IsMatch(this.textBox201_MaxTabTitleTextCount.Text, @"[^0-9]") )
             {
                 MessageBox.Show("タイトルの最大文字数は数値を入力してください。");
-                this.tabControl01_Settings.TabPages[1].Select();
+                this.tabControl01_Settings.SelectTab(1);
                 this.textBox201_MaxTabTitleTextCount.Focus();
                 return false;
             }
@@ -150,7 +150,7 @@ namespace Browser
             if ( Regex.IsMatch(this.textBox203_HistoryExpireDate.Text, @"[^0-9]") )
             {
                 MessageBox.Show("履歴保存日数は数値を入力してください。");
-                this.tabControl01_Settings.TabPages[1].Select();
+                this.tabControl01_Settings.SelectTab(1);
                 this.textBox203_HistoryExpireDate.Focus();
                 return false;
             }
@@ -159,7 +159,7 @@ namespace Browser
                 && this.textBox204_BrowserProgram.Text.Equals(String.Empty) )
             {
                 MessageBox.Show("外部ブラウザが入力されていません。");
-                this.tabControl01_Settings.TabPages[1].Select();
+                this.tabControl01_Settings.SelectTab(1);
                 this.textBox204_BrowserProgram.Focus();
                 return false;
             }
@@ -169,7 +169,7 @@ namespace Browser
                     || this.textBox302_LoginPassword.Text.Equals(String.Empty)) )
             {
                 MessageBox.Show("自動ログインの情報が入力されていません。");
-                this.tabControl01_Settings.TabPages[2].Select();
+                this.tabControl01_Settings.SelectTab(2);
                 if ( this.textBox301_LoginMailAddress.Text.Equals(String.Empty) )
                 {
                     this.textBox301_LoginMailAddress.Focus();
@@ -185,7 +185,7 @@ namespace Browser
                 && this.textBox401_SwfPlayerProgram.Text.Equals(String.Empty) )
             {
                 MessageBox.Show("SWFプレイヤーが選択されていません。");
-                this.tabControl01_Settings.TabPages[3].Select();
+                this.tabControl01_Settings.SelectTab(3);
                 return false;
             }
 
@@ -195,7 +195,7 @@ namespace Browser
                 || Regex.IsMatch(this.textBox502_ProxyPort.Text, @"[^0-9]")) )
             {
                 MessageBox.Show("プロクシの情報が正しく入力されていません。");
-                this.tabControl01_Settings.TabPages[4].Select();
+                this.tabControl01_Settings.SelectTab(4);
                 if ( this.textBox501_ProxyAddress.Text.Equals(String.Empty) )
                 {
                     this.textBox501_ProxyAddress.Focus();
@@ -211,7 +211,7 @@ namespace Browser
                 && this.textBox504_LocalProxyProgram.Text.Equals(String.Empty) )
             {
                 MessageBox.Show("プロクシプログラムが選択されていません。");
-                this.tabControl01_Settings.TabPages[4].Select();
+                this.tabControl01_Settings.SelectTab(4);
                 return false;
             }
 
@@ -223,7 +223,7 @@ namespace Browser
             if ( Regex.IsMatch(this.textBox505_LocalProxyProgramInvokeWaitSeconds.Text, @"[^0-9]") )
             {
                 MessageBox.Show("起動待ち時間は数字を入力してください。");
-                this.tabControl01_Settings.TabPages[4].Select();
+                this.tabControl01_Settings.SelectTab(4);
                 return false;
             }
 
@@ -273,6 +273,7 @@ namespace Browser
             {
                 textBox102_SaveFolder.Text = folderDialog.SelectedPath;
             }
+            folderDialog.Dispose();
         }
 
         private void button201_SelectBrowserProgram_Click(object sender, EventArgs e)
@@ -286,6 +287,7 @@ namespace Browser
             {
                 textBox204_BrowserProgram.Text = openFileDialog.FileName;
             }
+            openFileDialog.Dispose();
         }
 
         private void button401_SelectSwfPlayer_Click(object sender, EventArgs e)
@@ -299,6 +301,7 @@ namespace Browser
             {
                 textBox401_SwfPlayerProgram.Text = openFileDialog.FileName;
             }
+            openFileDialog.Dispose();
         }
 
         private void button501_SelectProxyProgram_Click(object sender, EventArgs e)
@@ -312,6 +315,7 @@ namespace Browser
             {
                 textBox504_LocalProxyProgram.Text = openFileDialog.FileName;
             }
+            openFileDialog.Dispose();
         }
     }
 }

@@ -221,8 +221,8 @@ namespace FavoriteManage
             {
                 if (tn.Nodes.Count != 0)
                 {
-                    foreach (TreeNode child in tn.Nodes)
-                        this.FvRemoveItem(child);
+                    for (int i = tn.Nodes.Count - 1; i >= 0; i--)
+                        this.FvRemoveItem(tn.Nodes[i]);
                 }
 
                 
@@ -300,6 +300,8 @@ namespace FavoriteManage
                         this.FvEditItem(tn, dialog.TitleText, dialog.UrlText, dialog.CommentText);
                     }
                 }
+
+                dialog.Dispose();
 
                 return true;
 
@@ -732,6 +734,7 @@ namespace FavoriteManage
         {
             FavoriteItem item = this.favorites[(long)node.Tag];
             item.Index = node.Index;
+            item.RelationNode = node;
 
             TreeNode parent = node.Parent;
             if (parent == null)
@@ -744,6 +747,9 @@ namespace FavoriteManage
                 item.ParentKey = (long)parent.Tag;
                 item.ParentFullPath = parent.FullPath;
             }
+
+            foreach (TreeNode child in node.Nodes)
+                syncNodePositionChange(child);
         }
 
         /// <summary>

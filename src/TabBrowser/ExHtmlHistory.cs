@@ -178,11 +178,13 @@ namespace TabBrowser
             if (iTravLog.GetTitle(out ptr) == S_OK)
             {
                 this.title = Marshal.PtrToStringUni(ptr);
+                Marshal.FreeCoTaskMem(ptr);
             }
 
             if (iTravLog.GetURL(out ptr) == S_OK)
             {
                 this.url = Marshal.PtrToStringUni(ptr);
+                Marshal.FreeCoTaskMem(ptr);
             }
         }
 

@@ -444,7 +444,7 @@ namespace TabBrowser
                 Uri x = new Uri(URL, UriKind.Absolute);
                 TbOpenNewWindow(x, tabIndex, focus);
             }
-            catch (Exception) {
+            catch (UriFormatException) {
                 // 絶対URIとして解釈できない場合、res://ieframe.dll/syntax.htm#に飛ばす
                 TbOpenNewWindow("res://ieframe.dll/syntax.htm#" + URL, tabIndex, focus);
             }
@@ -495,6 +495,7 @@ namespace TabBrowser
             // ==== このタブにフォーカスする ====
             if (focus)
             {
+                TbSelectedTab = tb;
                 tb.Focus();
             }
         }
@@ -593,6 +594,8 @@ namespace TabBrowser
         {
             HtmlDocument d = ((WebBrowser)sender).Document;
             // ---- Doc系 (マウスジェスチャー) ----
+            d.Body.MouseDown -= new HtmlElementEventHandler(Body_MouseDown);
+            d.Body.MouseUp -= new HtmlElementEventHandler(Body_MouseUp);
             d.Body.MouseDown += new HtmlElementEventHandler(Body_MouseDown);
             d.Body.MouseUp += new HtmlElementEventHandler(Body_MouseUp);
             // ---- Link系 ----
@@ -1049,7 +1052,7 @@ namespace TabBrowser
             // toolStripMenuItem102_CloseAllTabs
             // 
             this.toolStripMenuItem102_CloseAllTabs.Name = "toolStripMenuItem102_CloseAllTabs";
-            this.toolStripMenuItem102_CloseAllTabs.ShortcutKeys = ((Keys)((Keys.T | Keys.Control)));
+            this.toolStripMenuItem102_CloseAllTabs.ShortcutKeys = ((Keys)((Keys.W | Keys.Shift | Keys.Control)));
             this.toolStripMenuItem102_CloseAllTabs.Size = new System.Drawing.Size(260, 22);
             this.toolStripMenuItem102_CloseAllTabs.Text = "すべてのタブを閉じる(&A)";
             toolStripMenuItem102_CloseAllTabs.Click += new EventHandler(toolStripMenuItem102_CloseAllTabs_Click);
@@ -1074,6 +1077,7 @@ namespace TabBrowser
             this.toolStripMenuItem103_TabPageList.Name = "toolStripMenuItem103_TabPageList";
             this.toolStripMenuItem103_TabPageList.Size = new System.Drawing.Size(260, 22);
             this.toolStripMenuItem103_TabPageList.Text = "開いているタブの一覧";
+            toolStripMenuItem103_TabPageList.DropDownItemClicked += new ToolStripItemClickedEventHandler(ctxMenuPageList_ItemClicked);
             // 
             // toolStripSeparator102
             // 
@@ -1154,6 +1158,7 @@ namespace TabBrowser
             {
                 toolStripMenuItem107_LockThisTab.Checked = TbGetTab(ContextMenuTargetTab).IsLocked;
             }
+            toolStripMenuItem103_TabPageList.DropDownItems.Clear();
             get_PageListMenu(toolStripMenuItem103_TabPageList.DropDownItems, true);
         }
         #region - Closeボタンなど -

@@ -78,6 +78,16 @@ namespace TabBrowser
             base.DetachSink();
         }
 
+        protected override void Dispose(bool disposing)
+        {
+            if (disposing)
+            {
+                ctxHistoryList.ImageList.Dispose();
+                ctxHistoryList.Dispose();
+            }
+            base.Dispose(disposing);
+        }
+
         protected override void WndProc(ref Message m)
         {
             if (m.Msg == 513)   //WM_LBUTTONDOWN
@@ -138,7 +148,7 @@ namespace TabBrowser
         {
             int index = ctxHistoryList.Items.IndexOf(e.ClickedItem);
 
-            MessageBox.Show("Clicked Item :\n" + travelLog[index].Title + "\n" + travelLog[index].Url);
+            System.Diagnostics.Debug.WriteLine("Clicked Item :\n" + travelLog[index].Title + "\n" + travelLog[index].Url);
             this.History.TravelTo((index + 1) * (travelLogIsBack ? -1 : 1));
         }
 
@@ -179,7 +189,7 @@ namespace TabBrowser
         /// </summary>
         public TravelLogEntry[] GetBrowserBackHistory
         {
-            get { return this.History.EnumEntries(TLENUMF.TLEF_RELATIVE_BACK, 10); }
+            get { return this.History == null ? null : this.History.EnumEntries(TLENUMF.TLEF_RELATIVE_BACK, 10); }
         }
 
         /// <summary>
@@ -187,7 +197,7 @@ namespace TabBrowser
         /// </summary>
         public TravelLogEntry[] GetBrowserForwardHistory
         {
-            get { return this.History.EnumEntries(TLENUMF.TLEF_RELATIVE_FORE, 10); }
+            get { return this.History == null ? null : this.History.EnumEntries(TLENUMF.TLEF_RELATIVE_FORE, 10); }
         }
         //------------------------------------------------------------------------------------------------
         [ComImport, Guid("34A715A0-6587-11D0-924A-0020AFC7AC4D"), TypeLibType(TypeLibTypeFlags.FHidden), InterfaceType(ComInterfaceType.InterfaceIsIDispatch)]

@@ -56,19 +56,25 @@ public class SettingsFormTests : IDisposable
     public void OkWithValidValuesSavesThemForTheNextLoad()
     {
         Enter(folder, "2", "http://home.example/");
+        ((CheckBox)Part(form, "checkBox301_IsAutoLoginEnabled")).Checked = true;
+        ((TextBox)Part(form, "textBox301_LoginMailAddress")).Text = "me@home.example";
+        ((TextBox)Part(form, "textBox302_LoginPassword")).Text = "secret1";
         Assert.Equal(0, ClickOk());
         Assert.True(form.IsDisposed);
+        Assert.DoesNotContain("secret1", File.ReadAllText(ConfigFile));
         BoonSerializableConfig loaded = new BoonSerializableConfig();
         loaded.deserializeConfigValue();
         Assert.Equal(folder, loaded.saveFolderPath);
         Assert.Equal(2, loaded.maxDownloadConnections);
         Assert.Equal("http://home.example/", loaded.homeUrl);
+        Assert.Equal("secret1", loaded.loginPassword);
     }
 
     [Theory]
     [InlineData("", "1")]
     [InlineData("/no/such/folder", "1")]
     [InlineData(null, "4")]
+    [InlineData(null, "12")]
     public void OkWithAnInvalidValueKeepsTheDialogOpenAndSavesNothing(string saveFolder, string connections)
     {
         Enter(saveFolder ?? folder, connections, "http://home.example/");
