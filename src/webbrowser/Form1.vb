@@ -50,12 +50,10 @@ Public Class Form1
     ''' loaded. The WebBrowser control can raise this more than once for a page with frames, and
     ''' each time the fields are filled again.
     ''' </summary>
-    Private Sub browser_Navigated(ByVal sender As Object, ByVal e As System.Windows.Forms.WebBrowserDocumentCompletedEventArgs) Handles browser.DocumentCompleted
+    Private Sub browser_DocumentCompleted(ByVal sender As Object, ByVal e As System.Windows.Forms.WebBrowserDocumentCompletedEventArgs) Handles browser.DocumentCompleted
         ' The details are read and the window sized only on the first completed document. That
         ' first one comes from the start address set on the browser in the designer.
         If firsttime = True Then
-            Dim fsreadc As Integer
-            Dim fsreadn As Integer
             Dim fn As String = "details.txt"
             ' File number 1 is closed first so that FileOpen does not fail if that number was left
             ' open.
@@ -87,16 +85,14 @@ Public Class Form1
 
                 End Try
             End If
-            fsreadc = Screen.PrimaryScreen.Bounds.Width
-            fsreadn = Screen.PrimaryScreen.Bounds.Height
-            Me.Width = fsreadc
-            Me.Height = fsreadn
+            Me.Width = Screen.PrimaryScreen.Bounds.Width
+            Me.Height = Screen.PrimaryScreen.Bounds.Height
 
         End If
         ' This is cleared outside the If block so it holds even when the dialog path navigates
         ' away.
         firsttime = False
-        disablebuttons()
+        updatebuttons()
         ' The address box shows the URL the browser actually ended on, which may differ from the
         ' one requested after a redirect.
         txtlocation.Text = browser.Url.ToString
@@ -130,10 +126,10 @@ Public Class Form1
         FileClose(3)
     End Sub
     ''' <summary>
-    ''' Despite its name, this both enables and disables Back and Forward so they match the
-    ''' browser's history. It is called again after each completed page.
+    ''' Enables or disables Back and Forward so they match the browser's history. It is called
+    ''' again after each completed page.
     ''' </summary>
-    Private Sub disablebuttons()
+    Private Sub updatebuttons()
         If browser.CanGoForward = True Then
             cmdnext.Enabled = True
         Else
@@ -154,7 +150,7 @@ Public Class Form1
     End Sub
     Private Sub ToolStripButton1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton1.Click
         Try
-            disablebuttons()
+            updatebuttons()
             If txtlocation.Text.StartsWith("http://") Then
 
                 browser.Navigate(txtlocation.Text)
@@ -723,7 +719,6 @@ Public Class Form1
             ' the Catch below and the designer label. All of them must change together with the
             ' pages list.
             buttoncount.Text = Str(count) & " of 459"
-            printdata = printdata
             browser.Navigate(pages(printdata))
         Catch ex As Exception
             buttoncount.Text = Str(count) & " of 459"
