@@ -12,11 +12,11 @@ Public Class frmdetails
         Form1.suser = txtUsername.Text
         Form1.spwd = txtPassword.Text
 
-        OpenDetails()
+        SaveDetails()
         Me.Close()
     End Sub
 
-    Private Sub OpenDetails()
+    Private Sub SaveDetails()
         ' Closes every open file so that file number 1 is free.
         FileClose()
 
@@ -35,25 +35,25 @@ Public Class frmdetails
 
     Private Sub frmdetails_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim sfilename As String = "details.txt"
-        Dim strow As String = ""
-        Dim strpwd As String = ""
+        Dim surl As String = ""
+        Dim spwd As String = ""
         Dim semail As String = ""
-        Dim sgender As String = ""
+        Dim suser As String = ""
         FileClose(1)
         ' Before the details are first saved there is no file, and the fields stay empty.
         If IO.File.Exists(sfilename) Then
             FileOpen(1, sfilename, OpenMode.Input)
-            Input(1, strow)
+            Input(1, surl)
             Input(1, semail)
-            Input(1, sgender)
-            Input(1, strpwd)
+            Input(1, suser)
+            Input(1, spwd)
             FileClose(1)
         End If
 
-        txtPadUrl.Text = strow
+        txtPadUrl.Text = surl
         txtEmail.Text = semail
-        txtUsername.Text = sgender
-        txtPassword.Text = strpwd
+        txtUsername.Text = suser
+        txtPassword.Text = spwd
     End Sub
 End Class
 End Namespace
