@@ -91,8 +91,8 @@ namespace FavoriteManage
             }
 
 
-            TreeNode node = createNodeFromItem((FavoriteItem)item);
-            this.favorites.Add(key, (FavoriteItem)item);
+            TreeNode node = createNodeFromItem(item);
+            this.favorites.Add(key, item);
 
             if (target == null)
             {
@@ -168,8 +168,8 @@ namespace FavoriteManage
             }
 
 
-            TreeNode node = createNodeFromItem((FavoriteItem)item);
-            this.favorites.Add(key, (FavoriteItem)item);
+            TreeNode node = createNodeFromItem(item);
+            this.favorites.Add(key, item);
 
             if (target == null)
             {
